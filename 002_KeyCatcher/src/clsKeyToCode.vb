@@ -46,9 +46,7 @@ Public Class clsKeyToCode
 
     ' Change code in Net CLR to KeyCode
     Select Case strKeyName
-      Case "C"
-        strKeyName = "A"
-      Case "P"
+      Case "PAUSE"
         strKeyName = "Pause"
       Case "SCROLL"
         strKeyName = "ScrollLock"

@@ -9,7 +9,7 @@ Imports System.Text
 Public Class clsUpdate
   Public Shared Function CheckUpdate() As String
     ' PURPOSE:    CheckUpdate current version
-    Const cURL = "https://updates.example/"
+    Dim cURL As String = System.Configuration.ConfigurationManager.AppSettings("UpdateURL")
     Dim webRequest As HttpWebRequest
     Dim webResponse As HttpWebResponse
     Dim reader As StreamReader
