@@ -210,9 +210,10 @@ Public Class MainWindow
     Try
 
       ' Text is appended with no separator. Clearing the test box then raises TextChanged, which
-      ' disables Test.
+      ' disables Test, and a Tab captured later starts a new "{TAB}".
       Me.txtSave.Text &= Me.txtTest.Text
       Me.txtTest.Text = String.Empty
+      m_PrevKey = String.Empty
 
     Catch ex As Exception
       ' == ERROR =======================================================

@@ -96,11 +96,11 @@ Public Class clsKeyToCode
     End Select
 
     ' Any remaining name longer than two characters that begins with "NU", such as "NUMPAD5",
-    ' becomes "Num".
+    ' becomes "Num" with its digit, such as "Num5".
     If Len(strKeyName) > 2 Then
       Select Case strKeyName.Substring(0, 2)
         Case "NU"
-          strKeyName = "Num"
+          strKeyName = strKeyName.Replace("NUMPAD", "Num")
       End Select
     End If
 

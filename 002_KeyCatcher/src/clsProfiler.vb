@@ -26,9 +26,9 @@ Public Class clsProfiler
       lPosition = sPath.IndexOf("AutoIt3")
       If lPosition > -1 Then
         ' Check found path directory
-        sPathAU3 = sPath.Substring(0, lPosition + 7) & "\"
-        ' This takes the PATH text up to and including "AutoIt3" and adds a backslash. For
-        ' example, PATH "C:\AutoIt3;C:\Windows" gives position 3 and the path "C:\AutoIt3\".
+        sPathAU3 = sPath.Substring(0, lPosition + 7).Split(System.IO.Path.PathSeparator).Last & "\"
+        ' This takes the PATH entry up to and including "AutoIt3" and adds a backslash. For
+        ' example, PATH "C:\Windows;C:\AutoIt3" gives the path "C:\AutoIt3\".
         bFound = System.IO.File.Exists(sPathAU3 & "AutoIt3.exe")
         If bFound Then
           bEnv = CheckFunctions(AutoItX)

@@ -33,6 +33,8 @@ Public Class clsUpdate
     strbResult = New StringBuilder()
 
     strResult = reader.ReadToEnd
+    reader.Close()
+    webResponse.Close()
     ' Single quotes become double quotes, so attribute tests such as the one on the div line match
     ' either quoting style.
     strResult = strResult.Replace("'", """")
@@ -64,7 +66,8 @@ Public Class clsUpdate
       If bSelect AndAlso strLine.Contains("</div>") Then bEnd = True
     Next
 
-    strResultDoc &= "</div>"
+    ' The closing div is added only when no collected line holds one.
+    If Not bEnd Then strResultDoc &= "</div>"
     strResultDoc &= vbNewLine
     strResultDoc &= "  </data>"
     strResultDoc &= vbNewLine

@@ -34,7 +34,10 @@ Public Class clsProfilerTests
   Public Sub CheckProfiler_IsTrueWhenAutoIt3FolderHoldsExe()
     File.WriteAllText(Path.Combine(m_Folder, "AutoIt3", "AutoIt3.exe"), String.Empty)
     Environment.SetEnvironmentVariable("PATH", Path.Combine(m_Folder, "AutoIt3") & Path.PathSeparator & m_OldPath)
+    Assert.True(KeyCatcher.clsProfiler.CheckProfiler)
 
+    ' The AutoIt3 folder is found after other PATH entries too
+    Environment.SetEnvironmentVariable("PATH", m_Folder & Path.PathSeparator & Path.Combine(m_Folder, "AutoIt3"))
     Assert.True(KeyCatcher.clsProfiler.CheckProfiler)
   End Sub
 
