@@ -11,15 +11,15 @@ Public Class SolmezaBar
     ''' Value and Maximum are kept here as well as on pBar so the percentage can be worked out from
     ''' the stored numbers.
     ''' </summary>
-    Private m_Maximun As Integer
+    Private m_Maximum As Integer
     Private m_Value As Integer = 0
 
     Public Property Maximum As Integer
         Get
-            Return m_Maximun
+            Return m_Maximum
         End Get
         Set(ByVal value As Integer)
-            m_Maximun = value
+            m_Maximum = value
             pBar.Maximum = value
         End Set
     End Property
@@ -42,7 +42,7 @@ Public Class SolmezaBar
                 Dim iPercent As Integer = 0
                 ' Integer division truncates: Value 37 of Maximum 80 gives 3700 \ 80 = 46. A zero
                 ' Maximum shows 0 % instead of dividing by zero.
-                If m_Maximun <> 0 Then iPercent = (m_Value * 100) \ m_Maximun
+                If m_Maximum <> 0 Then iPercent = (m_Value * 100) \ m_Maximum
                 .FontWeight = FontWeights.Bold
                 .FontSize = 14
                 ' Past half, the centred text lies over the filled bar, so it turns light.
