@@ -9,7 +9,7 @@ Imports System.Text
 Public Class clsUpdate
   Public Shared Function CheckUpdate() As String
     ' PURPOSE:    CheckUpdate current version
-    Dim cURL As String = System.Configuration.ConfigurationManager.AppSettings("UpdateURL")
+    Dim strURL As String = System.Configuration.ConfigurationManager.AppSettings("UpdateURL")
     Dim webRequest As HttpWebRequest
     Dim webResponse As HttpWebResponse
     Dim reader As StreamReader
@@ -19,12 +19,12 @@ Public Class clsUpdate
     Dim xmlDoc As XmlDocument
     Dim xmlList As XmlNodeList
     Dim xmlNode As XmlNode
-    Dim nodeList As XmlElement
+    Dim xmlDiv As XmlElement
     Dim strVersionCurr As String
     Dim strVersionLast As String
 
     xmlDoc = New XmlDocument()
-    webRequest = CType(HttpWebRequest.Create(cURL), HttpWebRequest)
+    webRequest = CType(HttpWebRequest.Create(strURL), HttpWebRequest)
     ' GetResponse throws on network or HTTP failure. Nothing here catches it, so it reaches the
     ' caller.
     webResponse = CType(webRequest.GetResponse(), HttpWebResponse)
@@ -87,8 +87,8 @@ Public Class clsUpdate
 
     ' Retrieve latest version data
     For Each xmlNode In xmlList
-      nodeList = xmlNode.SelectSingleNode("div[@id='keycatcher']")
-      strVersionLast = nodeList.SelectSingleNode("span[@id='version']").InnerText
+      xmlDiv = xmlNode.SelectSingleNode("div[@id='keycatcher']")
+      strVersionLast = xmlDiv.SelectSingleNode("span[@id='version']").InnerText
       ' Checking above current version
       Dim verLast As Version = Nothing
       If Version.TryParse(strVersionLast, verLast) AndAlso verLast > Version.Parse(strVersionCurr) Then CheckUpdate = strVersionLast
