@@ -48,7 +48,7 @@ Public Class MainWindow
     ' PURPOSE:    Disable test code capture
     Try
 
-      Me.txtTest.Background = CType(Brushes.LightPink, Brush)
+      Me.txtTest.Background = Brushes.LightPink
       Me.txtTest.Background = CType(New BrushConverter().ConvertFrom("#F4D0D5"), Brush)
       Capture = False
 

@@ -24,9 +24,7 @@ Public Class clsKeyToCode
   ''' </summary>
   Public Shared Function PreviewKeyUp(ByVal sender As Object, ByVal e As KeyEventArgs) As String
     ' PURPOSE:    Translates form keys into commands
-    Dim strCode As String
-    strCode = AccordingCode(e.Key)
-    PreviewKeyUp = strCode
+    PreviewKeyUp = AccordingCode(e.Key)
   End Function
 
   ''' <summary>

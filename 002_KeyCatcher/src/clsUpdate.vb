@@ -1,7 +1,6 @@
 Imports System.Xml
 Imports System.IO
 Imports System.Net
-Imports System.Text
 
 ''' <summary>
 ''' CheckUpdate current version
@@ -13,7 +12,6 @@ Public Class clsUpdate
     Dim webRequest As HttpWebRequest
     Dim webResponse As HttpWebResponse
     Dim reader As StreamReader
-    Dim strbResult As StringBuilder
     Dim strResult As String
     Dim strResultDoc As String
     Dim xmlDoc As XmlDocument
@@ -29,8 +27,6 @@ Public Class clsUpdate
     ' caller.
     webResponse = CType(webRequest.GetResponse(), HttpWebResponse)
     reader = New StreamReader(webResponse.GetResponseStream())
-
-    strbResult = New StringBuilder()
 
     strResult = reader.ReadToEnd
     reader.Close()
